@@ -131,8 +131,9 @@ Public Class Settings
     End Sub
     Public Shared Function GetAppPath() As String
         Dim myAppPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
-        ' A leading "file:\" is cut off so the result can be combined as a plain path.
-        If myAppPath.StartsWith("file:\") Then myAppPath = myAppPath.Substring(6)
+        ' A leading "file:" is cut off so the result can be combined as a plain path: "file:\C:\x"
+        ' gives "C:\x" on Windows, "file:/x" gives "/x" on Unix.
+        If myAppPath.StartsWith("file:") Then myAppPath = myAppPath.Substring(5).TrimStart("\"c)
         Return myAppPath
     End Function
 End Class
