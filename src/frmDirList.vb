@@ -44,8 +44,8 @@ Partial Public Class frmDirList
             .BeginUpdate()
             .Items.Clear()
             ' The root has no parent, so the back entry is only offered below it.
-            ' DirectoryInfo.Parent would be Nothing at "\".
-            If CurrentDir <> "\" Then
+            ' DirectoryInfo.Parent is Nothing at the root, "\" or "/".
+            If di.Parent IsNot Nothing Then
                 .Items.Add(New ListViewItem(BackDir))
             End If
             For Each s In List
