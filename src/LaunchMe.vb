@@ -162,6 +162,8 @@ Public Class LaunchMe
         ' Text that is empty after stripping returns an empty list rather than every file.
         If SearchString = "" Then Return mySearchResult
         If Config.UseCache Then
+            ' The names are lowered below, so the text is lowered too.
+            SearchString = SearchString.ToLower
             For Each sfile As SearchFile In GetCache()
                 'Search Filename
                 Dim myresult As String = sfile.FileName.ToLower
