@@ -17,10 +17,10 @@ Friend Module Fixture
     End Sub
 
     ''' <summary>
-    ''' Makes a new folder holding the named programs, see AddProgram.
+    ''' Makes a new folder holding the named programs, see AddProgram. tests/run deletes them all.
     ''' </summary>
     Public Function MakeFolder(ByVal ParamArray names() As String) As String
-        Dim folder As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
+        Dim folder As String = Path.Combine(Path.GetTempPath, "RenreRen.Tests", Path.GetRandomFileName)
         Directory.CreateDirectory(folder)
         For Each name As String In names
             AddProgram(folder, name)
