@@ -107,8 +107,10 @@ Public Class JobTests
         Dim parts = folder.Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
         Tap(dirList, parts(0))
         Tap(dirList, "[..]")
-        ' Back at the root, which has no parent.
-        Assert.DoesNotContain("[..]", dirList.lstDirectory.Items.Cast(Of ListViewItem).Select(Function(item) item.Text))
+        ' Back at the root, which has no parent; the folders are listed in alphabetical order.
+        Dim atRoot = dirList.lstDirectory.Items.Cast(Of ListViewItem).Select(Function(item) item.Text).ToList
+        Assert.DoesNotContain("[..]", atRoot)
+        Assert.Equal(atRoot.OrderBy(Function(folderName) folderName, System.StringComparer.CurrentCultureIgnoreCase), atRoot)
         For Each part In parts.Concat({"sub", "[..]"})
             Tap(dirList, part)
         Next
