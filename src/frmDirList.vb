@@ -17,6 +17,9 @@ Partial Public Class frmDirList
             .Items.Clear()
             Dim de As LaunchMe.DirListEntry
             For Each de In frmLaunchMe.theLaunchMe.Config.SearchDirectories
+                ' The box gets its own copy of the extensions, so Close and Dismiss leaves the
+                ' settings as they were.
+                de.BaseExtensions = New List(Of String)(de.BaseExtensions)
                 .Items.Add(de)
             Next
             ' The first directory is selected so its extensions and subfolder setting load at
