@@ -71,13 +71,13 @@ Public Class frmLaunchMe
 
     Private Sub Run(ByVal File As String)
 
-        ' Any exception from starting the file is discarded, so the launcher closes whether or not
-        ' the start succeeded.
+        ' A file that cannot be started is named in a message and the launcher stays open.
         Try
             System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(File, ""))
 
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show("""" & File & """ could not be started: " & ex.Message)
+            Return
         End Try
 
         frmDirList.Close()
