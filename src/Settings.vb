@@ -56,23 +56,22 @@ Public Class Settings
             Try
                 ' Any failure below replaces the partly filled list with the defaults.
                 SearchDirectories = New List(Of LaunchMe.DirListEntry)
-                Dim mysearchdirs As LaunchMe.DirListEntry
+                Dim myDirEntry As LaunchMe.DirListEntry
                 ' Every child element counts as a directory, whatever its name.
-                For Each sub_0 As XElement In cFile.Root.Element("SearchDirectories").Elements
+                For Each dirElement As XElement In cFile.Root.Element("SearchDirectories").Elements
 
-                    mysearchdirs.FullPath = sub_0.Element("BasePath").Value
+                    myDirEntry.FullPath = dirElement.Element("BasePath").Value
 
-                    mysearchdirs.BaseExtensions = New List(Of String)
-                    Dim temp_0 As XElement = sub_0.Element("Extensions")
-                    For Each sub_1 As XElement In temp_0.Elements
-                        mysearchdirs.BaseExtensions.Add(sub_1.Value)
+                    myDirEntry.BaseExtensions = New List(Of String)
+                    For Each extElement As XElement In dirElement.Element("Extensions").Elements
+                        myDirEntry.BaseExtensions.Add(extElement.Value)
                     Next
 
-                    mysearchdirs.SearchSubDirs = sub_0.Element("SearchSubDirs")
+                    myDirEntry.SearchSubDirs = dirElement.Element("SearchSubDirs")
 
                     ' BaseExtensions is a new list on each pass, so loaded entries never share
                     ' one.
-                    SearchDirectories.Add(New LaunchMe.DirListEntry(mysearchdirs.FullPath, mysearchdirs.BaseExtensions, mysearchdirs.SearchSubDirs))
+                    SearchDirectories.Add(New LaunchMe.DirListEntry(myDirEntry.FullPath, myDirEntry.BaseExtensions, myDirEntry.SearchSubDirs))
 
                 Next
             Catch
