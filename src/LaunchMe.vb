@@ -65,7 +65,6 @@ Public Class LaunchMe
         Dim myCacheList As New List(Of SearchFile)
         For Each sDir As DirListEntry In Config.SearchDirectories
             If Directory.Exists(sDir.FullPath) Then
-                Dim sDirInfo As New System.IO.DirectoryInfo(sDir.FullPath)
                 Dim mySearchDirs As New List(Of String)
                 mySearchDirs.Add(sDir.FullPath)
                 If (sDir.SearchSubDirs = True) Then
@@ -74,21 +73,21 @@ Public Class LaunchMe
                     ' subfolder is visited in turn, and Contains keeps a folder from being queued
                     ' twice.
                     Do While i < mySearchDirs.Count
-                        Dim ccDirInfo As New System.IO.DirectoryInfo(mySearchDirs(i))
-                        For Each cDirInfo In ccDirInfo.GetDirectories()
-                            If Not mySearchDirs.Contains(cDirInfo.FullName) Then
-                                mySearchDirs.Add(cDirInfo.FullName)
+                        Dim currentDirInfo As New System.IO.DirectoryInfo(mySearchDirs(i))
+                        For Each subDirInfo In currentDirInfo.GetDirectories()
+                            If Not mySearchDirs.Contains(subDirInfo.FullName) Then
+                                mySearchDirs.Add(subDirInfo.FullName)
                             End If
                         Next
                         i += 1
                     Loop
                 End If
-                For Each sd_entry As String In mySearchDirs
-                    Dim sdirinfo2 As New System.IO.DirectoryInfo(sd_entry)
+                For Each searchDir As String In mySearchDirs
+                    Dim searchDirInfo As New System.IO.DirectoryInfo(searchDir)
                     For Each ext As String In sDir.BaseExtensions
                         ' The pattern is "*" plus the extension, for example "*.lnk".
-                        For Each SearchFile As System.IO.FileInfo In sdirinfo2.GetFiles("*" & ext)
-                            Dim sfile As New SearchFile(SearchFile.FullName)
+                        For Each foundFile As System.IO.FileInfo In searchDirInfo.GetFiles("*" & ext)
+                            Dim sfile As New SearchFile(foundFile.FullName)
                             ' Skips a file already reached through another entry, such as
                             ' overlapping folders.
                             If Not myCacheList.Contains(sfile) Then myCacheList.Add(sfile)
@@ -101,12 +100,12 @@ Public Class LaunchMe
         myCacheList.Sort(New PathComparer)
         ' Overwrites the file with one path per line; the encoding must match the reader in
         ' GetCache.
-        Dim myoutSW As New IO.StreamWriter(Path.Combine(Settings.GetAppPath, CacheFileName), False, System.Text.Encoding.Unicode)
+        Dim cacheWriter As New IO.StreamWriter(Path.Combine(Settings.GetAppPath, CacheFileName), False, System.Text.Encoding.Unicode)
         For Each sfile As SearchFile In myCacheList
-            myoutSW.WriteLine(sfile.FullPath)
+            cacheWriter.WriteLine(sfile.FullPath)
         Next
-        myoutSW.Flush()
-        myoutSW.Close()
+        cacheWriter.Flush()
+        cacheWriter.Close()
         Return myCacheList
     End Function
     ''' <summary>
@@ -126,12 +125,12 @@ Public Class LaunchMe
         If Not CacheList Is Nothing Then Return CacheList
         If File.Exists(Path.Combine(Settings.GetAppPath, CacheFileName)) Then
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            Dim optioncache As New IO.StreamReader(Path.Combine(Settings.GetAppPath, CacheFileName), System.Text.Encoding.Unicode)
-            Do Until optioncache.EndOfStream
-                Dim myfile As New SearchFile(optioncache.ReadLine)
+            Dim cacheReader As New IO.StreamReader(Path.Combine(Settings.GetAppPath, CacheFileName), System.Text.Encoding.Unicode)
+            Do Until cacheReader.EndOfStream
+                Dim myfile As New SearchFile(cacheReader.ReadLine)
                 myCacheList.Add(myfile)
             Loop
-            optioncache.Close()
+            cacheReader.Close()
             Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             CacheList = myCacheList
             ' The file may be stale, so a rebuild is started at lower priority. Abort is called on
@@ -166,44 +165,42 @@ Public Class LaunchMe
             SearchString = SearchString.ToLower
             For Each sfile As SearchFile In GetCache()
                 'Search Filename
-                Dim myresult As String = sfile.FileName.ToLower
-                If myresult.StartsWith(SearchString) Then
+                Dim lowerName As String = sfile.FileName.ToLower
+                If lowerName.StartsWith(SearchString) Then
                     ' Inserting at myresindex keeps prefix matches together at the front in cache
                     ' order, while other matches are appended. Searching "wo" puts "word.lnk"
                     ' ahead of "notwork.exe".
                     mySearchResult.Insert(myresindex, sfile)
                     myresindex += 1
-                ElseIf myresult.Contains(SearchString) Then
+                ElseIf lowerName.Contains(SearchString) Then
                     mySearchResult.Add(sfile)
                 End If
-                myresult = Nothing
             Next
         Else
             ' Without a cache the folders are walked on every search, the same way as in
             ' CreateCache.
             For Each sDir As DirListEntry In Config.SearchDirectories
                 If Directory.Exists(sDir.FullPath) Then
-                    Dim sDirInfo As New System.IO.DirectoryInfo(sDir.FullPath)
                     Dim mySearchDirs As New List(Of String)
                     mySearchDirs.Add(sDir.FullPath)
                     If (sDir.SearchSubDirs = True) Then
                         Dim i As Integer = 0
                         Do While i < mySearchDirs.Count
-                            Dim ccDirInfo As New System.IO.DirectoryInfo(mySearchDirs(i))
-                            For Each cDirInfo In ccDirInfo.GetDirectories()
-                                If Not mySearchDirs.Contains(cDirInfo.FullName) Then
-                                    mySearchDirs.Add(cDirInfo.FullName)
+                            Dim currentDirInfo As New System.IO.DirectoryInfo(mySearchDirs(i))
+                            For Each subDirInfo In currentDirInfo.GetDirectories()
+                                If Not mySearchDirs.Contains(subDirInfo.FullName) Then
+                                    mySearchDirs.Add(subDirInfo.FullName)
                                 End If
                             Next
                             i += 1
                         Loop
                     End If
-                    For Each sd_entry As String In mySearchDirs
-                        Dim sdirinfo2 As New System.IO.DirectoryInfo(sd_entry)
+                    For Each searchDir As String In mySearchDirs
+                        Dim searchDirInfo As New System.IO.DirectoryInfo(searchDir)
                         For Each ext As String In sDir.BaseExtensions
                             ' For "wo" and ".exe" this pattern is "wo*.exe", the prefix matches.
-                            For Each SearchFile As System.IO.FileInfo In sdirinfo2.GetFiles(SearchString & "*" & ext)
-                                Dim sfile As New SearchFile(SearchFile.FullName)
+                            For Each foundFile As System.IO.FileInfo In searchDirInfo.GetFiles(SearchString & "*" & ext)
+                                Dim sfile As New SearchFile(foundFile.FullName)
                                 If Not mySearchResult.Contains(sfile) Then
                                     mySearchResult.Insert(myresindex, sfile)
                                     myresindex += 1
@@ -211,8 +208,8 @@ Public Class LaunchMe
                             Next
                             ' "*?wo*.exe" needs at least one character before the text, so it
                             ' finds only the inner matches.
-                            For Each SearchFile As System.IO.FileInfo In sdirinfo2.GetFiles("*?" & SearchString & "*" & ext)
-                                Dim sfile As New SearchFile(SearchFile.FullName)
+                            For Each foundFile As System.IO.FileInfo In searchDirInfo.GetFiles("*?" & SearchString & "*" & ext)
+                                Dim sfile As New SearchFile(foundFile.FullName)
                                 If Not mySearchResult.Contains(sfile) Then
                                     mySearchResult.Add(sfile)
                                 End If
