@@ -37,11 +37,11 @@ Partial Public Class frmDirList
         Dim di As New System.IO.DirectoryInfo(CurrentDir)
         Dim sdi As System.IO.DirectoryInfo
         Dim s As String
-        Dim List = New List(Of String)
+        Dim DirNames = New List(Of String)
         For Each sdi In di.GetDirectories
-            List.Add(sdi.Name)
+            DirNames.Add(sdi.Name)
         Next
-        List.Sort(New StringComparer)
+        DirNames.Sort(New StringComparer)
 
         With lstDirectory
             .BeginUpdate()
@@ -51,7 +51,7 @@ Partial Public Class frmDirList
             If di.Parent IsNot Nothing Then
                 .Items.Add(New ListViewItem(BackDir))
             End If
-            For Each s In List
+            For Each s In DirNames
                 .Items.Add(New ListViewItem(s))
             Next
             .EndUpdate()
