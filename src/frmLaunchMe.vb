@@ -137,15 +137,13 @@ Public Class frmLaunchMe
 
     Private Sub mniVisitBelbeNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniVisitBelbeNo.Click
 
-        Dim Temp As New System.Diagnostics.ProcessStartInfo("http://www.vendor-site.example", "")
-        System.Diagnostics.Process.Start(Temp)
+        System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("http://www.vendor-site.example", ""))
 
     End Sub
 
     Private Sub mniDonate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniDonate.Click
 
-        Dim Temp As New System.Diagnostics.ProcessStartInfo("http://www.vendor-site.example/donate.html", "")
-        System.Diagnostics.Process.Start(Temp)
+        System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("http://www.vendor-site.example/donate.html", ""))
 
     End Sub
 
